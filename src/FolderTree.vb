@@ -50,20 +50,20 @@ Public Class FolderTree
 #Region " Private Procedures "
 
     ''' <summary>Creates the treeview nodes.</summary>
-    ''' <param name="RootNode">The path of the root node.</param>
-    Private Sub SetTreeViewNodes(ByVal RootNode As String)
+    ''' <param name="rootFolder">The path of the root node.</param>
+    Private Sub SetTreeViewNodes(ByVal rootFolder As String)
         With Me.TreeView1
             .Nodes.Clear()
 
-            Dim rootNo As TreeNode
-            rootNo = New TreeNode(RootNode)
-            .Nodes.Add(rootNo)
+            Dim rootNode As TreeNode
+            rootNode = New TreeNode(rootFolder)
+            .Nodes.Add(rootNode)
             .BeginUpdate()
             ' Loads only the root's direct subfolders; deeper levels wait for expansion.
-            CreateNodes(rootNo)
+            CreateNodes(rootNode)
             .EndUpdate()
 
-            rootNo = Nothing
+            rootNode = Nothing
         End With
     End Sub
 
